@@ -226,6 +226,7 @@ Public Class Form1
     End Function
     Sub ConvertPPT2SWF()
 
+        ppTestApp = New PPApplication()
         Console.WriteLine("----------------[License test]--------------------")
         Dim path As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) + "\"
         If System.IO.File.Exists(path + "license.xml") Then
@@ -235,7 +236,6 @@ Public Class Form1
         SaveOptions()
         SetComplileState(False, ppTestApp.isLicenseValide)
         LicenseTest()
-        ppTestApp = New PPApplication()
         Console.WriteLine("----------------[BEGIN]--------------------")
         AddHandler ppTestApp.SlideRender, AddressOf Me.PpTestApp_OnSlideProcessedEvent
         AddHandler ppTestApp.ShapeRender, AddressOf Me.PpTestApp_OnShapeRender
@@ -360,8 +360,8 @@ Public Class Form1
     ''' Runs on the UI thread. The form does not respond until the library call returns.
     ''' </summary>
     Private Sub ConvertToManySwfs_SpecifiedSlides()
-        SaveOptions()
         ppTestApp = New PPApplication()
+        SaveOptions()
         Dim value As Integer = LicenseTest()
         Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[BEGIN]--------------------" + Chr(13) + Chr(10)
         ' The wait message appears only for the three usable modes. The conversion below runs
@@ -380,8 +380,8 @@ Public Class Form1
         Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[END]--------------------" + Chr(13) + Chr(10)
     End Sub
     Private Sub ConvertToOneSwf_SpecifiedSlides()
-        SaveOptions()
         ppTestApp = New PPApplication()
+        SaveOptions()
         SWFfilename = Me.outputPath.Text + System.IO.Path.GetFileName(Me.inputPath.Text)
         ' Unlike the main Convert path, every ".ppt" is replaced here, with no check on where
         ' it occurs.
@@ -402,8 +402,8 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' ConvertPPT2SWF reads ppTestApp before it creates its own instance, so an instance
-        ' has to exist from the moment the form loads.
+        ' Render Thumbnails converts with the instance that exists when it is clicked, so an
+        ' instance has to exist from the moment the form loads.
         ppTestApp = New PPApplication()
         comboExportMode.SelectedIndex = 0
         ' Index 0 is RelativeToSlide, and index 2 is PNG.
