@@ -110,6 +110,9 @@ Public Class FormTests
                      Dim before As Integer() = Players()
                      preview.PerformClick()
                      WaitFor(Function() Players().Except(before).Any())
+                     ' The player stays open only when it finds slides.xml beside it.
+                     Thread.Sleep(3000)
+                     Assert.NotEmpty(Players().Except(before))
                      For Each id As Integer In Players().Except(before)
                          Diagnostics.Process.GetProcessById(id).Kill()
                      Next

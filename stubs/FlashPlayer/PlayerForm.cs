@@ -4,6 +4,7 @@
 using System;
 using System.Drawing;
 using System.IO;
+using System.Reflection;
 using System.Text;
 using System.Windows.Forms;
 using System.Xml.Linq;
@@ -12,7 +13,8 @@ namespace FlashPlayer
 {
 	class PlayerForm : Form
 	{
-		readonly string folder = AppDomain.CurrentDomain.BaseDirectory;
+		// Started as "data\index.exe" under Mono, only its location keeps the folder.
+		readonly string folder = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location.Replace('\\', '/'));
 		readonly XElement slides;
 		readonly ListBox list = new ListBox();
 		readonly PictureBox picture = new PictureBox();
