@@ -111,9 +111,10 @@ namespace Selvorix.PPLibrary.Tests
 		public void ARangeIsClippedToTheDeck()
 		{
 			string folder = NewFolder();
-			new PPApplication().ConvertPPT2SWF(Deck, folder, 2, 9);
-			Assert.Equal(new[] { "slide2.swf", "slide3.swf" },
-				XElement.Load(Path.Combine(folder, "slides.xml")).Elements().Select(e => (string)e.Attribute("File")));
+			new PPApplication { NavigationPanel = true, WaitBeforeAutoSlideChange = 2.5f }.ConvertPPT2SWF(Deck, folder, 2, 9);
+			XElement slides = XElement.Load(Path.Combine(folder, "slides.xml"));
+			Assert.Equal(new[] { "slide2.swf", "slide3.swf" }, slides.Elements().Select(e => (string)e.Attribute("File")));
+			Assert.Equal(new[] { "true", "2.5" }, new[] { (string)slides.Attribute("NavigationPanel"), (string)slides.Attribute("WaitBeforeAutoSlideChange") });
 			Assert.False(File.Exists(Path.Combine(folder, "slide1.swf")));
 		}
 
@@ -128,6 +129,18 @@ namespace Selvorix.PPLibrary.Tests
 			Assert.Equal(3 * 6, swf.FrameCount);
 			Assert.Equal(stops, swf.StopFrames);
 			Assert.Equal(2, swf.Count(28));
+		}
+
+		[Theory]
+		[InlineData(false, 0xD8, 0x43)]
+		[InlineData(true, 0x50, 0x41)]
+		public void HighQualityWritesPngAndSmoothImageASmoothedFill(bool option, int imageByte, int fill)
+		{
+			string output = Path.Combine(NewFolder(), "deck.swf");
+			new PPApplication { HightQuality = option, SmoothImage = option }.ConvertPPT2SWFFile(Deck, output, 1f);
+			List<KeyValuePair<int, byte[]>> frame = new Swf(output).Frames[0];
+			Assert.Equal(imageByte, frame.First(t => t.Key == 21).Value[3]);
+			Assert.Equal(fill, frame.First(t => t.Key == 2).Value[20]);
 		}
 
 		[Fact]
