@@ -183,15 +183,12 @@ namespace Selvorix.PPLibrary
 			return slides[k];
 		}
 
-		/// <summary>The shapes of the slide being converted, its effects' shapes included.</summary>
-		int shapeTotal;
-
 		void NextShape(int current, int total)
 		{
 			if (stopped)
 				throw new OperationCanceledException();
 			if (ShapeRender != null)
-				ShapeRender(current, shapeTotal > 0 ? shapeTotal : total);
+				ShapeRender(current, total);
 		}
 
 		void ConvertSlides(string input, string folder, int startSlide, int endSlide, bool standaloneMaster)
@@ -303,8 +300,10 @@ namespace Selvorix.PPLibrary
 				.Concat(slide.Shapes.Where(s => !RenderEffects || !slide.IsAnimated(s))).ToList();
 			List<Effect> effects = RenderEffects ? slide.Effects.Where(e => slide.Shapes.Exists(s => s.Id == e.ShapeId)).ToList()
 				: new List<Effect>();
-			shapeTotal = shapes.Count + effects.Count;
-			using (Bitmap image = SlideRenderer.Render(p, shapes, Scaled(p.Width), Scaled(p.Height), !drawMaster, NextShape))
+			// The effects' shapes count among the slide's shapes.
+			int total = shapes.Count + effects.Count;
+			using (Bitmap image = SlideRenderer.Render(p, shapes, Scaled(p.Width), Scaled(p.Height), !drawMaster,
+				(j, m) => NextShape(j, total)))
 				swf.Place(image, 0, 0, 1, !drawMaster);
 			if (ConvertAudio)
 				swf.StartSound(slide.Sound);
@@ -312,14 +311,13 @@ namespace Selvorix.PPLibrary
 			foreach (Effect effect in effects)
 			{
 				Shape shape = slide.Shapes.Find(s => s.Id == effect.ShapeId);
-				NextShape(shapes.Count + depth, shapeTotal);
+				NextShape(shapes.Count + depth, total);
 				if (IsStartOnClick && effect.Trigger == Effect.OnClick)
 					swf.Stop();
 				swf.ShowFrame();
 				using (Bitmap image = SlideRenderer.RenderShape(shape, ScaleFactor))
 					swf.Place(image, (int)(shape.Bounds.X * ScaleFactor), (int)(shape.Bounds.Y * ScaleFactor), ++depth, true);
 			}
-			shapeTotal = 0;
 			return depth;
 		}
 

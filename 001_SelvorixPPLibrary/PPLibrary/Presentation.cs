@@ -51,21 +51,18 @@ namespace Selvorix.PPLibrary
 
 		public static Presentation Open(string path, string paramName)
 		{
-			byte[] data;
+			MemoryStream data = new MemoryStream();
 			try
 			{
 				using (RootStorage root = RootStorage.OpenRead(path))
 				using (CfbStream stream = root.OpenStream("PowerPoint Document"))
-				{
-					data = new byte[stream.Length];
-					stream.Read(data, 0, data.Length);
-				}
+					stream.CopyTo(data);
 			}
 			catch (Exception e)
 			{
 				throw new ArgumentException("is not a PowerPoint file that can be read: " + e.Message, paramName);
 			}
-			return new Presentation(path, Record.Parse(data, 0, data.Length));
+			return new Presentation(path, Record.Parse(data.ToArray(), 0, (int)data.Length));
 		}
 
 		Presentation(string path, List<Record> top)
