@@ -124,9 +124,10 @@ namespace Selvorix.PPLibrary
 			if (wav == null || wav.Length < 12 || Encoding.ASCII.GetString(wav, 8, 4) != "WAVE")
 				return;
 			int format = 0, channels = 0, rate = 0, bits = 0, dataStart = -1, dataLength = 0;
-			for (int i = 12; i + 8 <= wav.Length; i += 8 + BitConverter.ToInt32(wav, i + 4) + (BitConverter.ToInt32(wav, i + 4) & 1))
+			for (int i = 12, size; i + 8 <= wav.Length; i += 8 + size + (size & 1))
 			{
 				string id = Encoding.ASCII.GetString(wav, i, 4);
+				size = BitConverter.ToInt32(wav, i + 4);
 				if (id == "fmt ")
 				{
 					format = BitConverter.ToUInt16(wav, i + 8);
@@ -137,7 +138,7 @@ namespace Selvorix.PPLibrary
 				else if (id == "data")
 				{
 					dataStart = i + 8;
-					dataLength = Math.Min(BitConverter.ToInt32(wav, i + 4), wav.Length - dataStart);
+					dataLength = Math.Min(size, wav.Length - dataStart);
 				}
 			}
 			int rateCode = Array.IndexOf(new[] { 5512, 11025, 22050, 44100 }, rate);
