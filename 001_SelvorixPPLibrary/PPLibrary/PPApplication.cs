@@ -316,7 +316,7 @@ namespace Selvorix.PPLibrary
 					swf.Stop();
 				swf.ShowFrame();
 				using (Bitmap image = SlideRenderer.RenderShape(shape, ScaleFactor))
-					swf.Place(image, (int)(shape.Bounds.X * ScaleFactor), (int)(shape.Bounds.Y * ScaleFactor), ++depth, true);
+					swf.Place(image, (int)(shape.Bounds.X * ScaleFactor) - 1, (int)(shape.Bounds.Y * ScaleFactor) - 1, ++depth, true);
 			}
 			return depth;
 		}

@@ -33,16 +33,19 @@ namespace Selvorix.PPLibrary
 			return image;
 		}
 
-		/// <summary>One shape alone on a transparent image of its anchor's size.</summary>
+		/// <summary>
+		/// One shape alone on a transparent image of its anchor's size and a pixel's margin, drawn
+		/// as in the slide image; it belongs one pixel up and left of its scaled anchor.
+		/// </summary>
 		public static Bitmap RenderShape(Shape shape, float scale)
 		{
-			Bitmap image = new Bitmap(Math.Max((int)Math.Ceiling(shape.Bounds.Width * scale) + 1, 1),
-				Math.Max((int)Math.Ceiling(shape.Bounds.Height * scale) + 1, 1));
+			Bitmap image = new Bitmap(Math.Max((int)Math.Ceiling(shape.Bounds.Width * scale) + 3, 1),
+				Math.Max((int)Math.Ceiling(shape.Bounds.Height * scale) + 3, 1));
 			using (Graphics g = Graphics.FromImage(image))
 			{
 				g.Clear(Color.Transparent);
 				g.ScaleTransform(scale, scale);
-				Draw(g, shape, shape.Bounds.X, shape.Bounds.Y);
+				Draw(g, shape, ((int)(shape.Bounds.X * scale) - 1) / scale, ((int)(shape.Bounds.Y * scale) - 1) / scale);
 			}
 			return image;
 		}

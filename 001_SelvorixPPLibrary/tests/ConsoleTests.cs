@@ -1,3 +1,4 @@
+using System.Drawing;
 using System.IO;
 using System.Linq;
 using Xunit;
@@ -46,6 +47,9 @@ namespace Selvorix.PPLibrary.Tests
 			Assert.Equal(2 + 3 * 12, swf.FrameCount);
 			Assert.Equal(new[] { 1, 38 }, swf.StopFrames);
 			Assert.Equal(360, swf.Image(0).Width);
+			// An animated box keeps its top-left and bottom-right corners at that size.
+			Bitmap box = swf.Image(1);
+			Assert.True(Dark(box, new Rectangle(0, 0, 3, 3)) && Dark(box, new Rectangle(box.Width - 3, box.Height - 3, 3, 3)));
 		}
 
 		[Fact]
