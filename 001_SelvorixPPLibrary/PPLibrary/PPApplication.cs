@@ -315,8 +315,10 @@ namespace Selvorix.PPLibrary
 				if (IsStartOnClick && effect.Trigger == Effect.OnClick)
 					swf.Stop();
 				swf.ShowFrame();
-				using (Bitmap image = SlideRenderer.RenderShape(shape, ScaleFactor))
-					swf.Place(image, (int)(shape.Bounds.X * ScaleFactor) - 1, (int)(shape.Bounds.Y * ScaleFactor) - 1, ++depth, true);
+				// A pixel up and left of the scaled anchor, so the outline's top and left edges stay on the image.
+				Point at = new Point((int)(shape.Bounds.X * ScaleFactor) - 1, (int)(shape.Bounds.Y * ScaleFactor) - 1);
+				using (Bitmap image = SlideRenderer.RenderShape(shape, ScaleFactor, at))
+					swf.Place(image, at.X, at.Y, ++depth, true);
 			}
 			return depth;
 		}

@@ -35,9 +35,9 @@ namespace Selvorix.PPLibrary
 
 		/// <summary>
 		/// One shape alone on a transparent image of its anchor's size and a pixel's margin, drawn
-		/// as in the slide image; it belongs one pixel up and left of its scaled anchor.
+		/// as in the slide image when the image's top-left corner sits at the slide's pixel at.
 		/// </summary>
-		public static Bitmap RenderShape(Shape shape, float scale)
+		public static Bitmap RenderShape(Shape shape, float scale, Point at)
 		{
 			Bitmap image = new Bitmap(Math.Max((int)Math.Ceiling(shape.Bounds.Width * scale) + 3, 1),
 				Math.Max((int)Math.Ceiling(shape.Bounds.Height * scale) + 3, 1));
@@ -45,7 +45,7 @@ namespace Selvorix.PPLibrary
 			{
 				g.Clear(Color.Transparent);
 				g.ScaleTransform(scale, scale);
-				Draw(g, shape, ((int)(shape.Bounds.X * scale) - 1) / scale, ((int)(shape.Bounds.Y * scale) - 1) / scale);
+				Draw(g, shape, at.X / scale, at.Y / scale);
 			}
 			return image;
 		}
