@@ -7,6 +7,10 @@ using System.Linq;
 using System.Text;
 using Xunit;
 
+// libgdiplus draws text through cairo and pango, which crash the test host when two tests
+// render at once.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace Selvorix.PPLibrary.Tests
 {
 	static class Helpers
