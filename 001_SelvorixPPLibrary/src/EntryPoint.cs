@@ -123,7 +123,7 @@ namespace Selvorix.PPLibrary
 				if (parser.Exists("folder"))
 				{
 					outputFolder = parser["folder"].Value.ToString();
-					if (outputFolder.Substring(outputFolder.Length - 1, 1) != "\\")
+					if (outputFolder.Length == 0 || outputFolder.Substring(outputFolder.Length - 1, 1) != "\\")
 					{
 						outputFolder += "\\";
 					}
@@ -158,11 +158,11 @@ namespace Selvorix.PPLibrary
 
 				if (parser.Exists("scale"))
 				{
-					scaleFactor = parser.ToInt("scale");
+					scaleFactor = parser.ToInt("scale", scaleFactor);
 				}
 				if (parser.Exists("time"))
 				{
-					advanceTime = parser.ToInt("time");
+					advanceTime = parser.ToInt("time", advanceTime);
 				}
 			}
 
@@ -287,12 +287,15 @@ namespace Selvorix.PPLibrary
 					ppTestApp.CopyPlayerDataToFolder(outputFolder);
 				}
 
-				// copy player files to the destination folder when both specified folders exist
+				// copy the player files, then those of the source folder, to the destination folder
+				// when both specified folders exist
 				if (psource != null && pdestination != null)
 				{
 					if (Directory.Exists(psource) && Directory.Exists(pdestination))
 					{
 						ppTestApp.CopyPlayerDataToFolder(pdestination);
+						foreach (string file in Directory.GetFiles(psource))
+							File.Copy(file, pdestination + Path.GetFileName(file), true);
 					}
 				}
 			}
@@ -423,17 +426,16 @@ namespace Selvorix.PPLibrary
 			}
 		}
 
-		public int ToInt(string key)
+		public int ToInt(string key, int result)
 		{
 			string newKey = string.Concat("", key);
-			int result = 0;
 			if (Exists(newKey))
 			{
 				string temp = this[newKey].Value;
 				try
 				{
-					// A missing key or a value that does not parse yields 0, so "/scale:abc" sets
-					// the scale factor to 0 after printing the message.
+					// A missing key or a value that does not parse returns the given result, so
+					// "/scale:abc" keeps the scale factor's default after printing the message.
 					result = int.Parse(temp);
 				}
 				catch

@@ -72,12 +72,14 @@ namespace Selvorix.PPLibrary.Tests
 		}
 
 		[Fact]
-		public void ThePlayerGoesToPDestinationOnlyWhenBothFoldersExist()
+		public void ThePlayerAndPSourceGoToPDestinationOnlyWhenBothFoldersExist()
 		{
 			string source = NewFolder(), destination = NewFolder(), other = NewFolder();
+			File.WriteAllText(Path.Combine(source, "skin.xml"), "<skin/>");
 			Run(Exe, NewFolder(), "/in:" + Deck, "/psource:" + source, "/pdestination:" + destination);
 			Run(Exe, NewFolder(), "/in:" + Deck, "/psource:" + source + "/missing", "/pdestination:" + other);
 			Assert.True(File.Exists(Path.Combine(destination, "index.exe")));
+			Assert.Equal("<skin/>", File.ReadAllText(Path.Combine(destination, "skin.xml")));
 			Assert.Empty(Directory.GetFiles(other));
 		}
 
