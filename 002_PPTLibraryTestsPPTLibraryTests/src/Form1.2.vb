@@ -32,13 +32,13 @@ Class PPApplicationTest
     Public Sub ConvertPPT2SWF()
         If System.IO.File.Exists(filename) Then
             System.Console.WriteLine("----------------[BEGIN]--------------------")
-            ' Errors are swallowed, so END follows BEGIN even when conversion fails; a missing
-            ' file prints neither.
+            ' An error is printed before END; a missing file prints neither.
             Try
                 Dim fActic As New PPApplication()
                 fActic.HightQuality = HightQuality
                 fActic.ConvertPPT2SWF(filename, foldername)
-            Catch
+            Catch ex As Exception
+                System.Console.WriteLine(ex.Message)
             End Try
             System.Console.WriteLine("----------------[END]--------------------")
         End If

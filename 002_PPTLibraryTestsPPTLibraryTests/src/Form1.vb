@@ -105,7 +105,7 @@ Public Class Form1
         ' render, Preview does nothing.
         Select Case _convertType
             Case ConvertType.ctSlides
-                System.Diagnostics.Process.Start("data\index.exe")
+                System.Diagnostics.Process.Start(dataname + "index.exe")
             Case ConvertType.ctSingleFile
                 System.Diagnostics.Process.Start(SWFfilename)
         End Select
@@ -163,6 +163,7 @@ Public Class Form1
         ppTestApp = New PPApplication()
         Me.SaveOptions()
         LicenseTest()
+        SetComplileState(False, ppTestApp.isLicenseValide)
         Console.WriteLine("----------------[BEGIN]--------------------")
         AddHandler ppTestApp.SlideRender, AddressOf Me.PpTestApp_OnSlideProcessedEvent
         AddHandler ppTestApp.ShapeRender, AddressOf Me.PpTestApp_OnShapeRender
@@ -179,6 +180,10 @@ Public Class Form1
         Catch ex As ArgumentException
 
             MessageBox.Show(ex.ParamName + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
+
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         End Try
 
@@ -241,11 +246,15 @@ Public Class Form1
         AddHandler ppTestApp.ShapeRender, AddressOf Me.PpTestApp_OnShapeRender
         ' The same checkbox sets _convertType in btnConvertToSWF_Click, so the call made here
         ' and what Preview opens agree.
-        If checkCreateMaster.Checked Then
-            ppTestApp.ConvertPPT2SWF(filename, dataname)
-        Else : ppTestApp.ConvertPPT2SWFWithoutStandaloneMasterSwf(filename, dataname)
-        End If
-        ppTestApp.CopyPlayerDataToFolder(dataname)
+        Try
+            If checkCreateMaster.Checked Then
+                ppTestApp.ConvertPPT2SWF(filename, dataname)
+            Else : ppTestApp.ConvertPPT2SWFWithoutStandaloneMasterSwf(filename, dataname)
+            End If
+            ppTestApp.CopyPlayerDataToFolder(dataname)
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
         ppTestApp.EndSession()
         Console.WriteLine("----------------[END]--------------------")
 

@@ -106,7 +106,8 @@ Public Class FormTests
                      Next
                      ' Render Effects unticked: slide 1 is a single frame (the count after the header).
                      Assert.Equal(1, File.ReadAllBytes(Path.Combine(Data, "slide1.swf"))(8 + 17 + 2))
-                     Environment.CurrentDirectory = Bin
+                     ' The folder the deck was opened from, where a file dialog may leave the current directory.
+                     Environment.CurrentDirectory = Path.Combine(Bin, "samples")
                      Dim before As Integer() = Players()
                      preview.PerformClick()
                      WaitFor(Function() Players().Except(before).Any())
@@ -135,8 +136,12 @@ Public Class FormTests
                      Find(Of TextBox)(form, "textEndSlide").Text = "3"
                      Find(Of Button)(form, "buttonConvertSpecifiedSlides").PerformClick()
                      Assert.True(File.Exists(Path.Combine(Data, "deck.swf")))
+                     ' Save Text is ticked on the form, and the library's own default is off.
+                     Assert.True(File.Exists(Path.Combine(Data, "TextInfo.xml")))
+                     File.Delete(Path.Combine(Data, "TextInfo.xml"))
                      Find(Of CheckBox)(form, "checkConvertPpt2Swfs").Checked = True
                      Find(Of Button)(form, "buttonConvertSpecifiedSlides").PerformClick()
+                     Assert.True(File.Exists(Path.Combine(Data, "TextInfo.xml")))
                      Assert.False(File.Exists(Path.Combine(Data, "slide1.swf")))
                      Assert.True(File.Exists(Path.Combine(Data, "slide3.swf")))
                  End Sub)
@@ -146,14 +151,18 @@ Public Class FormTests
     Public Sub StopEndsTheConversionAndEnablesConvert()
         WithForm(Sub(form)
                      Open(form, "media.ppt")
-                     Find(Of CheckBox)(form, "checkConvertPpt2Swfs").Checked = True
                      Dim convert As Button = Find(Of Button)(form, "btnConvertToSWF")
                      Dim [stop] As Button = Find(Of Button)(form, "button3")
-                     convert.PerformClick()
-                     WaitFor(Function() [stop].Enabled)
-                     [stop].PerformClick()
-                     Assert.True(convert.Enabled)
-                     Assert.False([stop].Enabled)
+                     ' One SWF, then one SWF a slide.
+                     For Each separate As Boolean In {False, True}
+                         Find(Of CheckBox)(form, "checkConvertPpt2Swfs").Checked = separate
+                         convert.PerformClick()
+                         WaitFor(Function() [stop].Enabled)
+                         Assert.False(convert.Enabled)
+                         [stop].PerformClick()
+                         Assert.True(convert.Enabled)
+                         Assert.False([stop].Enabled)
+                     Next
                  End Sub)
     End Sub
 
