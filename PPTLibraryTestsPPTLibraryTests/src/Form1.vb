@@ -2,9 +2,9 @@ Imports Selvorix.PPLibrary
 
 Public Class Form1
     Dim toSingleFile As Boolean
-    Dim newThread As System.Threading.Thread       'Pt1
-    Dim filename As String                        'Pt1
-    Dim foldername As String                       'Pt1
+    Dim newThread As System.Threading.Thread
+    Dim filename As String
+    Dim foldername As String
     Dim dataname As String
     Dim SWFfilename As String
     Dim ThumbsPath As String
@@ -27,7 +27,7 @@ Public Class Form1
     Private Delegate Sub SetShapeProgressCallback(ByVal currentShape As Integer, ByVal totalShapes As Integer)
     Private Delegate Sub SetStartCallback()
     Private Delegate Sub SetTextCallback(ByVal text As String)
-    Private thumbsFormat As Selvorix.PPLibrary.ThumbsFormats
+    Private thumbsFormat As ThumbsFormats
 
     Public Sub New()
         ' This call is required by the Windows Form Designer.
@@ -121,7 +121,6 @@ Public Class Form1
         If open.ShowDialog = Windows.Forms.DialogResult.OK Then
             Me.inputPath.Text = open.FileName
             btnConvertToSWF.Enabled = True
-            btnConvertToSWF.Enabled = True
             buttonConvertSpecifiedSlides.Enabled = True
             btnThumbs.Enabled = True
             Me.outputPath.Text = execPath + "\data\"
@@ -146,7 +145,7 @@ Public Class Form1
 
     Private Sub button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'Start a thread that calls a parameterized function.
-        filename = Me.inputPath.Text   'Pt1
+        filename = Me.inputPath.Text
         dataname = Me.outputPath.Text
         Dim newTask As New System.Threading.ThreadStart(AddressOf ConvertPPT2SWF)
 
@@ -345,7 +344,7 @@ Public Class Form1
             _convertType = ConvertType.ctSingleFile
         Else
 
-            filename = Me.inputPath.Text   'Pt1
+            filename = Me.inputPath.Text
             dataname = Me.outputPath.Text
             Dim newTask As New System.Threading.ThreadStart(AddressOf ConvertPPT2SWF)
 
@@ -372,7 +371,7 @@ Public Class Form1
         ppTestApp = New PPApplication()
         SaveOptions()
         Dim value As Integer = LicenseTest()
-        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[BEGIN]--------------------" + Chr(13) + Chr(10)
+        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[BEGIN]--------------------" + vbCrLf
         ' The wait message appears only for the three usable modes. The conversion below runs
         ' whatever the mode.
         Select Case value
@@ -380,13 +379,13 @@ Public Class Form1
               License.LicenseMode.TrialMode, _
               License.LicenseMode.UnlimitedLicense
                 Dim isLicenseValide As Boolean = True
-                Me.richTextBox1.Text = Me.richTextBox1.Text + "Please, wait while converting..." + Chr(13) + Chr(10)
+                Me.richTextBox1.Text = Me.richTextBox1.Text + "Please, wait while converting..." + vbCrLf
         End Select
         ' The slide range is passed as the raw text of the two boxes, which default to 1 and
         ' 2.
         ppTestApp.ConvertPPT2SWF(inputPath.Text, Me.outputPath.Text, textStartSlide.Text, textEndSlide.Text)
         ppTestApp.CopyPlayerDataToFolder(Me.outputPath.Text)
-        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[END]--------------------" + Chr(13) + Chr(10)
+        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[END]--------------------" + vbCrLf
     End Sub
     Private Sub ConvertToOneSwf_SpecifiedSlides()
         ppTestApp = New PPApplication()
@@ -396,17 +395,17 @@ Public Class Form1
         ' it occurs.
         SWFfilename = SWFfilename.Replace(".ppt", ".swf")
         Dim value As Integer = LicenseTest()
-        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[BEGIN]--------------------" + Chr(13) + Chr(10)
+        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[BEGIN]--------------------" + vbCrLf
         Select Case value
             Case License.LicenseMode.ValideLicense, _
               License.LicenseMode.TrialMode, _
               License.LicenseMode.UnlimitedLicense
                 Dim isLicenseValide As Boolean = True
-                Me.richTextBox1.Text = Me.richTextBox1.Text + "Please, wait while converting..." + Chr(13) + Chr(10)
+                Me.richTextBox1.Text = Me.richTextBox1.Text + "Please, wait while converting..." + vbCrLf
         End Select
         ppTestApp.ConvertPPT2SWFFile(inputPath.Text, SWFfilename, textStartSlide.Text, textEndSlide.Text)
         ppTestApp.CopyPlayerDataToFolder(Me.outputPath.Text)
-        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[END]--------------------" + Chr(13) + Chr(10)
+        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[END]--------------------" + vbCrLf
         _convertType = ConvertType.ctSingleFile
     End Sub
 
@@ -424,13 +423,13 @@ Public Class Form1
         SaveOptions()
         Dim value As Integer = LicenseTest()
         Dim isLicenseValide As Boolean
-        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[BEGIN]--------------------" + Chr(13) + Chr(10)
+        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[BEGIN]--------------------" + vbCrLf
         Select Case value
             Case License.LicenseMode.ValideLicense, _
               License.LicenseMode.TrialMode, _
               License.LicenseMode.UnlimitedLicense
                 isLicenseValide = True
-                Me.richTextBox1.Text = Me.richTextBox1.Text + "Please, wait while converting..." + Chr(13) + Chr(10)
+                Me.richTextBox1.Text = Me.richTextBox1.Text + "Please, wait while converting..." + vbCrLf
         End Select
         ' Integer from text by implicit conversion. Non-numeric text throws
         ' InvalidCastException. The boxes default to 139 by 104.
@@ -438,26 +437,23 @@ Public Class Form1
         width = tbThumbsWidth.Text
         height = tbThumbsHeight.Text
 
-        Me.thumbsFormat = Selvorix.PPLibrary.ThumbsFormats.JPG
+        Me.thumbsFormat = ThumbsFormats.JPG
 
         ' The indexes follow the combo's items: JPG, BMP, GIF. With no selection (-1), the JPG
         ' default set above stays.
         Select Case cbThumbsFormat.SelectedIndex
             Case 0
-                Me.thumbsFormat = Selvorix.PPLibrary.ThumbsFormats.JPG
-                Exit Select
+                Me.thumbsFormat = ThumbsFormats.JPG
             Case 1
-                Me.thumbsFormat = Selvorix.PPLibrary.ThumbsFormats.BMP
-                Exit Select
+                Me.thumbsFormat = ThumbsFormats.BMP
             Case 2
-                Me.thumbsFormat = Selvorix.PPLibrary.ThumbsFormats.GIF
-                Exit Select
+                Me.thumbsFormat = ThumbsFormats.GIF
 
         End Select
         ' Re-read from the label, which holds the folder created when the file was opened.
         ThumbsPath = lblThumbs.Text
         ppTestApp.RenderThumbsToFolder(filename, ThumbsPath, thumbsFormat, width, height)
-        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[END]--------------------" + Chr(13) + Chr(10)
+        Me.richTextBox1.Text = Me.richTextBox1.Text + "----------------[END]--------------------" + vbCrLf
 
         _convertType = ConvertType.ctThubnails
     End Sub
