@@ -34,9 +34,9 @@ Class PPApplicationTest
             System.Console.WriteLine("----------------[BEGIN]--------------------")
             ' An error is printed before END; a missing file prints neither.
             Try
-                Dim fActic As New PPApplication()
-                fActic.HightQuality = HightQuality
-                fActic.ConvertPPT2SWF(filename, foldername)
+                Dim ppTestApp As New PPApplication()
+                ppTestApp.HightQuality = HightQuality
+                ppTestApp.ConvertPPT2SWF(filename, foldername)
             Catch ex As Exception
                 System.Console.WriteLine(ex.Message)
             End Try
