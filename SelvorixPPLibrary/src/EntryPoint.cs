@@ -117,12 +117,12 @@ namespace Selvorix.PPLibrary
 
 				if (parser.Exists("out"))
 				{
-					output = parser["out"].Value.ToString();
+					output = parser["out"].Value;
 				}
 
 				if (parser.Exists("folder"))
 				{
-					outputFolder = parser["folder"].Value.ToString();
+					outputFolder = parser["folder"].Value;
 					if (outputFolder.Length == 0 || outputFolder.Substring(outputFolder.Length - 1, 1) != "\\")
 					{
 						outputFolder += "\\";
@@ -131,7 +131,7 @@ namespace Selvorix.PPLibrary
 
 				if (parser.Exists("psource"))
 				{
-					psource = parser["psource"].Value.ToString();
+					psource = parser["psource"].Value;
 					if (psource.Length == 0 || psource.Substring(psource.Length - 1, 1) != "\\")
 					{
 						psource += "\\";
@@ -140,7 +140,7 @@ namespace Selvorix.PPLibrary
 
 				if (parser.Exists("pdestination"))
 				{
-					pdestination = parser["pdestination"].Value.ToString();
+					pdestination = parser["pdestination"].Value;
 					if (pdestination.Length == 0 || pdestination.Substring(pdestination.Length - 1, 1) != "\\")
 					{
 						pdestination += "\\";
@@ -428,10 +428,9 @@ namespace Selvorix.PPLibrary
 
 		public int ToInt(string key, int result)
 		{
-			string newKey = string.Concat("", key);
-			if (Exists(newKey))
+			if (Exists(key))
 			{
-				string temp = this[newKey].Value;
+				string temp = this[key].Value;
 				try
 				{
 					// A missing key or a value that does not parse returns the given result, so
